@@ -39,7 +39,7 @@ Partial Class FC2_QCTest
         '
         Me.Button1.Location = New System.Drawing.Point(79, 44)
         Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(72, 20)
+        Me.Button1.Size = New System.Drawing.Size(72, 23)
         Me.Button1.TabIndex = 0
         Me.Button1.Text = "Get File"
         '
@@ -103,7 +103,7 @@ Partial Class FC2_QCTest
         '
         Me.Button2.Location = New System.Drawing.Point(79, 223)
         Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(72, 20)
+        Me.Button2.Size = New System.Drawing.Size(72, 23)
         Me.Button2.TabIndex = 13
         Me.Button2.Text = "QUIT"
         '
