@@ -52,7 +52,7 @@ Public Class FC2_QCTest
         If OpenFileDialog.ShowDialog() = DialogResult.OK Then
             pictureName = OpenFileDialog.FileName
             Try
-                reader = New BinaryReader(File.Open(pictureName, FileMode.Open))
+                reader = New BinaryReader(File.Open(pictureName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
             Catch ex As Exception
                 MsgBox("ERROR: " & ex.ToString)
                 Return
