@@ -74,7 +74,7 @@ Public Class FC2_QCTest
                 For j As Integer = 0 To 255
                     ' Each byte becomes the character with the same code, and all 256 bytes are
                     ' copied, even those after the message.
-                    msgStr = msgStr + ChrW(CInt(errMsg(j)))
+                    msgStr = msgStr + ChrW(errMsg(j))
                 Next
 
                 MsgBox((retVal.ToString & " " & msgStr), , "ERROR")
